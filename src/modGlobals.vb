@@ -98,6 +98,7 @@ Public Module modGlobals
             lstHelp.Items.Add(New ListViewItem({Convert.ToString(row(0)), Convert.ToString(row(1))}) With {.Tag = row(returnField)})
         Next
         AddHandler lstHelp.ItemActivate, Sub()
+                                             If lstHelp.SelectedItems.Count = 0 Then Exit Sub
                                              result = Convert.ToString(lstHelp.SelectedItems(0).Tag)
                                              frmHelp.Close()
                                          End Sub
