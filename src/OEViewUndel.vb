@@ -68,6 +68,7 @@ Public Class OEViewUndel
         AlowEmail = (Mid(sAccess, 7, 1) = "1")
 
         cmdPrnt.Visible = AlowPrnt
+        CompanyProfileToolStripMenuItem.Visible = AlowExport
         cmdPrnt.Enabled = True
         datefm.Format = DateTimePickerFormat.Custom
         datefm.CustomFormat = sDTDefaultFMT
@@ -425,6 +426,35 @@ Public Class OEViewUndel
         Next
     End Sub
 
+    Private Sub vochtypeAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles vochtypeAll.Click
+        vochtypelist.ClearSelected()
+        For ilp As Integer = 0 To vochtypelist.Items.Count - 1
+            vochtypelist.SetItemCheckState(ilp, CheckState.Checked)
+        Next
+    End Sub
+
+    Private Sub vochtypeNone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles vochtypeNone.Click
+        vochtypelist.ClearSelected()
+        For ilp As Integer = 0 To vochtypelist.Items.Count - 1
+            vochtypelist.SetItemCheckState(ilp, CheckState.Unchecked)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Saves the printout's table to the .xls file the user names, which Excel opens as a sheet.
+    ''' </summary>
+    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+        If DataGridView1.Rows.Count <= 0 Then
+            MsgBox("Data not exist for selected criteria")
+            Exit Sub
+        End If
+
+        Dim dlgSave As New SaveFileDialog With {.Filter = "Excel files (*.xls)|*.xls", .DefaultExt = "xls"}
+        If dlgSave.ShowDialog() = DialogResult.OK Then
+            System.IO.File.WriteAllText(dlgSave.FileName, ConvertToHtmlFile())
+        End If
+    End Sub
+
     Private Sub DataGridView1_CellContentClick_1(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellContentClick
 
     End Sub
@@ -517,31 +547,27 @@ Public Class OEViewUndel
             strBuilder.Append("</tr>")
         Next
 
-        ' The totals row uses fixed positions, with quantity in the eighth cell and amount in the
-        ' ninth. It does not follow where the qty or netamnt columns sit in the grid.
+        ' The totals row follows the grid's visible columns: "Total : " in the cell before qty, the
+        ' quantity total under qty and the amount total under netamnt.
         strBuilder.Append("<tr align='center' valign='top'>")
-
-        strBuilder.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("Total : ")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='center' valign='top' style='border: solid 1px black;'>")
-        strBuilder.Append(tqty.Text)
-        strBuilder.Append("</td>")
-        strBuilder.Append("<td align='right' valign='top' style='border: solid 1px black;'>")
-        strBuilder.Append(tamount.Text)
-        strBuilder.Append("</td>")
+        For ivar As Integer = 0 To DataGridView1.Columns.Count - 1
+            If DataGridView1.Columns(ivar).Visible = True Then
+                Select Case DataGridView1.Columns(ivar).Name.ToUpper
+                    Case "QTY"
+                        strBuilder.Append("<td align='center' valign='top' style='border: solid 1px black;'>")
+                        strBuilder.Append(tqty.Text)
+                    Case "NETAMNT"
+                        strBuilder.Append("<td align='right' valign='top' style='border: solid 1px black;'>")
+                        strBuilder.Append(tamount.Text)
+                    Case Else
+                        strBuilder.Append("<td align='left' valign='top' style='border: solid 1px blue;'>")
+                        If ivar + 1 < DataGridView1.Columns.Count AndAlso DataGridView1.Columns(ivar + 1).Name.ToUpper = "QTY" Then
+                            strBuilder.Append("Total : ")
+                        End If
+                End Select
+                strBuilder.Append("</td>")
+            End If
+        Next
         strBuilder.Append("</tr>")
 
         strBuilder.Append("</table>")

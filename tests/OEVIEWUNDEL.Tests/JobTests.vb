@@ -8,6 +8,19 @@ Public Class JobTests
         Return ui.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) $"{r.Cells("brancode").Value} {r.Cells("vochno").Value} {r.Cells("itemcode").Value}").ToArray()
     End Function
 
+    ''' <summary>Checks a printout of the sample's Show: its heading, rows and totals row.</summary>
+    Private Shared Sub CheckPrintout(html As String)
+        Assert.Contains("<h1>Sample Trading Co.</center></h1>", html)
+        Assert.Contains("<h3>Undelivered Items</center></h3>", html)
+        Assert.Contains("For the Period : " & Format(DateSerial(Today.Year, Today.Month, 1), sDtFormatMMM) & " - " & Format(Today, sDtFormatMMM), html)
+        Assert.Equal(4 + 2, Text.RegularExpressions.Regex.Matches(html, "<tr ").Count)
+        Assert.Contains(">Harbor Stores<", html)
+        ' The grid's columns: qty is the 9th of 17, netamnt the 17th.
+        Dim totals As String() = Text.RegularExpressions.Regex.Matches(html.Substring(html.LastIndexOf("<tr ")), "<td[^>]*>([^<]*)</td>").Cast(Of Text.RegularExpressions.Match)().Select(Function(m) m.Groups(1).Value).ToArray()
+        Assert.Equal(17, totals.Length)
+        Assert.Equal({"Total : ", "22", "260.25"}, {totals(7), totals(8), totals(16)})
+    End Sub
+
     <Fact>
     Public Sub Start_OpensTheScreenWithItsDefaults()
         Drive(AddressOf Main,
@@ -22,6 +35,7 @@ Public Class JobTests
                   Assert.True(ui.BranchList.Visible)
                   Assert.Equal(6, ui.vochtypelist.Items.Count)
                   Assert.True(ui.cmdPrnt.Visible)
+                  Assert.True(ui.CompanyProfileToolStripMenuItem.Available)
                   ui.Close()
               End Sub)
     End Sub
@@ -29,13 +43,14 @@ Public Class JobTests
     <Fact>
     Public Sub Start_HidesPrintAndTheBranchListWhenNotAllowedOrSingle()
         LoadSettings()
-        sAccess = "1110111"
+        sAccess = "1110101"
         dtbranches = New DataView(dtbranches, "brancode = 1", "", DataViewRowState.CurrentRows).ToTable()
         snoofbranches = 1
         Drive(Sub() Call New OEViewUndel().ShowDialog(),
               Sub(f)
                   Dim ui As OEViewUndel = Screen()
                   Assert.False(ui.cmdPrnt.Visible)
+                  Assert.False(ui.CompanyProfileToolStripMenuItem.Available)
                   Assert.False(ui.BranchList.Visible)
                   Assert.False(ui.BranAll.Visible)
                   Assert.Equal(1, ui.BranchList.CheckedItems.Count)
@@ -140,11 +155,7 @@ Public Class JobTests
                   report.Close()
               End Sub,
               Sub(f) Screen().Close())
-        Assert.Contains("<h1>Sample Trading Co.</center></h1>", html)
-        Assert.Contains("<h3>Undelivered Items</center></h3>", html)
-        Assert.Contains("For the Period : " & Format(DateSerial(Today.Year, Today.Month, 1), sDtFormatMMM) & " - " & Format(Today, sDtFormatMMM), html)
-        Assert.Equal(4 + 2, Text.RegularExpressions.Regex.Matches(html, "<tr ").Count)
-        Assert.Contains(">Harbor Stores<", html)
+        CheckPrintout(html)
     End Sub
 
     <Fact>
@@ -226,6 +237,45 @@ Public Class JobTests
                   Assert.Equal({"1 - Main"}, ui.BranchList.CheckedItems.Cast(Of String)())
                   ui.Close()
               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub VoucherTypeButtons_CheckAllOrNone()
+        Drive(AddressOf Main,
+              Sub(f)
+                  Dim ui As OEViewUndel = Screen()
+                  ui.vochtypeAll.PerformClick()
+                  Assert.Equal(6, ui.vochtypelist.CheckedItems.Count)
+                  ui.vochtypeNone.PerformClick()
+                  Assert.Equal(0, ui.vochtypelist.CheckedItems.Count)
+                  ui.Close()
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExportToExcel_SavesThePrintoutsTableToTheNamedFile()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
+        Drive(AddressOf Main,
+              Sub(f) Screen().cmdShowReport.PerformClick(),
+              Sub(f) Screen().CompanyProfileToolStripMenuItem.PerformClick(),
+              Sub(dialog)
+                  Assert.Equal("Save As", dialog.Text)
+                  dialog.Controls.OfType(Of ComboBox)().Single(Function(c) c.Text = "").Text = file
+                  dialog.Controls.OfType(Of Button)().Single(Function(b) b.Text = "Save").PerformClick()
+              End Sub,
+              Sub(f) Screen().Close())
+        CheckPrintout(IO.File.ReadAllText(file))
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
+    Public Sub ExportToExcel_WithAnEmptyGrid_SaysSo()
+        Dim said As String = Nothing
+        Drive(AddressOf Main,
+              Sub(f) Screen().CompanyProfileToolStripMenuItem.PerformClick(),
+              Sub(box) said = Ok(box),
+              Sub(f) Screen().Close())
+        Assert.Equal("Data not exist for selected criteria", said)
     End Sub
 
     <Fact>
