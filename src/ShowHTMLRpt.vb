@@ -3,9 +3,4 @@
 ''' </summary>
 Public Class ShowHTMLRpt
 
-    Public Sub New()
-        ' This call is required by the Windows Form Designer.
-        InitializeComponent()
-    End Sub
-
 End Class
