@@ -57,8 +57,9 @@ Module Program
                             Send(stream, Done(&H0, 0))
                     End Select
                 Loop
-            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is EndOfStreamException
-                ' The client closed the connection.
+            Catch ex As Exception
+                ' The client closed the connection, or sent what the stand-in does not read: that
+                ' connection ends, the others go on.
             End Try
         End Using
     End Sub
