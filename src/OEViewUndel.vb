@@ -426,17 +426,13 @@ Public Class OEViewUndel
         Next
     End Sub
 
-    Private Sub vochtypeAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles vochtypeAll.Click
+    ''' <summary>
+    ''' Select ALL checks every voucher type, Select None unchecks them all.
+    ''' </summary>
+    Private Sub vochtypeAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles vochtypeAll.Click, vochtypeNone.Click
         vochtypelist.ClearSelected()
         For ilp As Integer = 0 To vochtypelist.Items.Count - 1
-            vochtypelist.SetItemCheckState(ilp, CheckState.Checked)
-        Next
-    End Sub
-
-    Private Sub vochtypeNone_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles vochtypeNone.Click
-        vochtypelist.ClearSelected()
-        For ilp As Integer = 0 To vochtypelist.Items.Count - 1
-            vochtypelist.SetItemCheckState(ilp, CheckState.Unchecked)
+            vochtypelist.SetItemCheckState(ilp, If(sender Is vochtypeAll, CheckState.Checked, CheckState.Unchecked))
         Next
     End Sub
 
