@@ -8,6 +8,11 @@ Public Class JobTests
         Return ui.DataGridView1.Rows.Cast(Of DataGridViewRow)().Select(Function(r) $"{r.Cells("brancode").Value} {r.Cells("vochno").Value} {r.Cells("itemcode").Value}").ToArray()
     End Function
 
+    ''' <summary>The open screen's toolbar button or menu item of that name.</summary>
+    Private Shared Function ToolItem(name As String) As ToolStripItem
+        Return GetType(OEViewUndel).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen())
+    End Function
+
     ''' <summary>Checks a printout of the sample's Show: its heading, rows and totals row.</summary>
     Private Shared Sub CheckPrintout(html As String)
         Assert.Contains("<h1>Sample Trading Co.</center></h1>", html)
@@ -158,11 +163,13 @@ Public Class JobTests
         CheckPrintout(html)
     End Sub
 
-    <Fact>
-    Public Sub Print_WithAnEmptyGrid_SaysSo()
+    <Theory>
+    <InlineData("cmdPrnt")>
+    <InlineData("CompanyProfileToolStripMenuItem")>
+    Public Sub PrintOrExport_WithAnEmptyGrid_SaysSo(item As String)
         Dim said As String = Nothing
         Drive(AddressOf Main,
-              Sub(f) Screen().cmdPrnt.PerformClick(),
+              Sub(f) ToolItem(item).PerformClick(),
               Sub(box) said = Ok(box),
               Sub(f) Screen().Close())
         Assert.Equal("Data not exist for selected criteria", said)
@@ -269,19 +276,9 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub ExportToExcel_WithAnEmptyGrid_SaysSo()
-        Dim said As String = Nothing
-        Drive(AddressOf Main,
-              Sub(f) Screen().CompanyProfileToolStripMenuItem.PerformClick(),
-              Sub(box) said = Ok(box),
-              Sub(f) Screen().Close())
-        Assert.Equal("Data not exist for selected criteria", said)
-    End Sub
-
-    <Fact>
     Public Sub Close_EndsTheProgramFromEachOfItsButtons()
         For Each name As String In {"cmdExt", "ExitToolStripMenuItem2", "ExitToolStripMenuItem"}
-            Drive(AddressOf Main, Sub(f) CType(GetType(OEViewUndel).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen()), ToolStripItem).PerformClick())
+            Drive(AddressOf Main, Sub(f) ToolItem(name).PerformClick())
             Assert.Empty(Application.OpenForms)
         Next
     End Sub
