@@ -375,14 +375,14 @@ Public Class OEViewUndel
 
     ''' <summary>
     ''' Cells are looked up by the query's column names, so renaming those aliases breaks this. A
-    ''' header double-click (row -1) errors silently, and ShowSourceDoc is still called with branch
-    ''' 0 and empty voucher values.
+    ''' header double-click (row -1) opens nothing.
     ''' </summary>
     Private Sub DataGridView1_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellDoubleClick
         Dim xBranCode As Decimal = 0
         Dim xVochType As String
         Dim xVochNo As String
 
+        If e.RowIndex < 0 Then Exit Sub
         On Error Resume Next
         With DataGridView1
             xBranCode = Val(.Rows(e.RowIndex).Cells("brancode").Value)
