@@ -54,7 +54,7 @@ Public Class OEViewUndel
     End Function
 
 
-    Private Sub GLTranlist_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub OEViewUndel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = sMenudesc
         Me.Tag = sFormpara
 
@@ -68,7 +68,7 @@ Public Class OEViewUndel
         AlowEmail = (Mid(sAccess, 7, 1) = "1")
 
         cmdPrnt.Visible = AlowPrnt
-        CompanyProfileToolStripMenuItem.Visible = AlowExport
+        ExportToExcelToolStripMenuItem.Visible = AlowExport
         cmdPrnt.Enabled = True
         datefm.Format = DateTimePickerFormat.Custom
         datefm.CustomFormat = sDTDefaultFMT
@@ -362,7 +362,7 @@ Public Class OEViewUndel
 
     End Sub
 
-    Private Sub GLTranlist_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+    Private Sub OEViewUndel_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -439,7 +439,7 @@ Public Class OEViewUndel
     ''' <summary>
     ''' Saves the printout's table to the .xls file the user names, which Excel opens as a sheet.
     ''' </summary>
-    Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CompanyProfileToolStripMenuItem.Click
+    Private Sub ExportToExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToExcelToolStripMenuItem.Click
         If DataGridView1.Rows.Count <= 0 Then
             MsgBox("Data not exist for selected criteria")
             Exit Sub

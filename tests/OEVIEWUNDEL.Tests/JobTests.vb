@@ -40,7 +40,7 @@ Public Class JobTests
                   Assert.True(ui.BranchList.Visible)
                   Assert.Equal(6, ui.vochtypelist.Items.Count)
                   Assert.True(ui.cmdPrnt.Visible)
-                  Assert.True(ui.CompanyProfileToolStripMenuItem.Available)
+                  Assert.True(ui.ExportToExcelToolStripMenuItem.Available)
                   ui.Close()
               End Sub)
     End Sub
@@ -55,7 +55,7 @@ Public Class JobTests
               Sub(f)
                   Dim ui As OEViewUndel = Screen()
                   Assert.False(ui.cmdPrnt.Visible)
-                  Assert.False(ui.CompanyProfileToolStripMenuItem.Available)
+                  Assert.False(ui.ExportToExcelToolStripMenuItem.Available)
                   Assert.False(ui.BranchList.Visible)
                   Assert.False(ui.BranAll.Visible)
                   Assert.Equal(1, ui.BranchList.CheckedItems.Count)
@@ -165,7 +165,7 @@ Public Class JobTests
 
     <Theory>
     <InlineData("cmdPrnt")>
-    <InlineData("CompanyProfileToolStripMenuItem")>
+    <InlineData("ExportToExcelToolStripMenuItem")>
     Public Sub PrintOrExport_WithAnEmptyGrid_SaysSo(item As String)
         Dim said As String = Nothing
         Drive(AddressOf Main,
@@ -264,7 +264,7 @@ Public Class JobTests
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".xls")
         Drive(AddressOf Main,
               Sub(f) Screen().cmdShowReport.PerformClick(),
-              Sub(f) Screen().CompanyProfileToolStripMenuItem.PerformClick(),
+              Sub(f) Screen().ExportToExcelToolStripMenuItem.PerformClick(),
               Sub(dialog)
                   Assert.Equal("Save As", dialog.Text)
                   dialog.Controls.OfType(Of ComboBox)().Single(Function(c) c.Text = "").Text = file
