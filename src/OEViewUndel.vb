@@ -167,7 +167,7 @@ Public Class OEViewUndel
     Private Sub cmdShowReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShowReport.Click
         Dim TRANSTBL As DataTable
         Dim iNoofDays As Integer
-        Dim objCurrencies As Object
+        Dim objBranch As Object
         Dim objVochtype As Object
         Dim sVochtypes As String
 
@@ -191,7 +191,7 @@ Public Class OEViewUndel
         End If
 
         sbranlist = ""
-        For Each objCurrencies In BranchList.CheckedItems
+        For Each objBranch In BranchList.CheckedItems
             ' Any non-zero length counts as True here, so a comma goes before every item except
             ' the first.
             If Len(Trim(sbranlist)) Then
@@ -199,8 +199,8 @@ Public Class OEViewUndel
             End If
             ' Only the first character of each checked item is kept. Checked "1 - Main" and "2 -
             ' North" give "1,2".
-            sbranlist = sbranlist & VB.Left(UCase(objCurrencies.ToString), 1)
-        Next objCurrencies
+            sbranlist = sbranlist & VB.Left(UCase(objBranch.ToString), 1)
+        Next objBranch
 
         If Not (Len(Trim(sbranlist)) > 0) Then
             MsgBox("Invalid Branch Selection!")
@@ -354,8 +354,8 @@ Public Class OEViewUndel
         Me.Cursor = Cursors.Default
 
         ' ShowDialog blocks until the report window is closed.
-        Dim FrmGp As New ShowHTMLRpt
-        With FrmGp
+        Dim FrmReport As New ShowHTMLRpt
+        With FrmReport
             .WebBrowser1.DocumentText = sHTMLcontent
             .ShowDialog()
         End With
@@ -461,8 +461,8 @@ Public Class OEViewUndel
     ''' </summary>
     Private Function ConvertToHtmlFile() As String
         Dim htmlcontent As String = ""
-        Dim Cheques As String
-        Dim Vouchers As String
+        Dim AllColumns As String
+        Dim RightAlignedColumns As String
 
         Dim strBuilder As New StringBuilder()
         strBuilder.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
@@ -484,13 +484,13 @@ Public Class OEViewUndel
 
         strBuilder.Append("<br />")
 
-        Cheques = ""
+        AllColumns = ""
 
 
-        Cheques = "ROWID,BRANCODE,VOCHTYPE,VOCHNO,VOCHDATE,PRTYNAME,TRANNO,ITEMCODE,ITEMDESC,BRANDDESC,"
-        Cheques = Cheques & "QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
-        Vouchers = ""
-        Vouchers = "ROWID,TRANNO,QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
+        AllColumns = "ROWID,BRANCODE,VOCHTYPE,VOCHNO,VOCHDATE,PRTYNAME,TRANNO,ITEMCODE,ITEMDESC,BRANDDESC,"
+        AllColumns = AllColumns & "QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
+        RightAlignedColumns = ""
+        RightAlignedColumns = "ROWID,TRANNO,QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
 
         strBuilder.Append("<p class='ex1'>")
         strBuilder.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
@@ -511,7 +511,7 @@ Public Class OEViewUndel
                 If DataGridView1.Columns(ivar).Visible = True Then
                     ' This is a substring test on the comma list. Any column name found inside it,
                     ' such as QTY or RATE, is right-aligned.
-                    If Vouchers.Contains(DataGridView1.Columns(ivar).Name.ToUpper) Then
+                    If RightAlignedColumns.Contains(DataGridView1.Columns(ivar).Name.ToUpper) Then
                         strBuilder.Append("<td align='right' valign='top' style='border: solid 1px blue;'>")
                         If IsDBNull(DataGridView1.Rows(ilpRow).Cells(ivar).Value) Then
                             ' A null or blank value prints a non-breaking space so the cell keeps
