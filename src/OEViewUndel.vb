@@ -33,7 +33,7 @@ Public Class OEViewUndel
         Dim KeyCode As Integer = msg.WParam.ToInt32()
         Select Case CType(KeyCode, Keys)
             Case Keys.Enter
-                Dim ctlname As String = Me.ActiveControl.GetType().Name.Trim.ToString.ToUpper
+                Dim ctlname As String = Me.ActiveControl.GetType().Name.Trim.ToUpper
                 If ctlname = "TextBox".ToUpper Then
                     SendKeys.Send("{tab}")
                     Return True
@@ -72,16 +72,13 @@ Public Class OEViewUndel
         cmdPrnt.Enabled = True
         datefm.Format = DateTimePickerFormat.Custom
         datefm.CustomFormat = sDTDefaultFMT
-        datefm.Format = DateTimePickerFormat.Custom
-        datefm.CustomFormat = sDTDefaultFMT
         ' The formatted string is converted back to a Date implicitly, so sDTDefaultFMT output
         ' must be parseable in the current culture.
-        datefm.Value = Format(mdatefm, sDTDefaultFMT).ToString
-        dateto.Value = Format(mdateto, sDTDefaultFMT).ToString
+        datefm.Value = Format(mdatefm, sDTDefaultFMT)
 
         dateto.Format = DateTimePickerFormat.Custom
         dateto.CustomFormat = sDTDefaultFMT
-        dateto.Value = Format(mdateto, sDTDefaultFMT).ToString
+        dateto.Value = Format(mdateto, sDTDefaultFMT)
 
         BranchList.Enabled = True
         BranchList.Items.Clear()
@@ -171,13 +168,12 @@ Public Class OEViewUndel
         Dim objVochtype As Object
         Dim sVochtypes As String
 
-        mdatefm = Format(datefm.Value, sDTDefaultFMT).ToString
-        mdateto = Format(dateto.Value, sDTDefaultFMT).ToString
+        mdatefm = Format(datefm.Value, sDTDefaultFMT)
+        mdateto = Format(dateto.Value, sDTDefaultFMT)
         ' Counts the days from the start date to now, inclusive. With a limit of 90 and a start
         ' 100 days back, the count is 101, so the range is reset to 90 days back through 60 days
         ' back. The query is not run, so the user sees the new range first.
         If Not sReportLimitDays = 0 Then
-            iNoofDays = 0
             iNoofDays = DateDiff(DateInterval.Day, mdatefm, Now)
             iNoofDays = iNoofDays + 1
             If iNoofDays > sReportLimitDays Then
@@ -289,7 +285,6 @@ Public Class OEViewUndel
 
         mQuery = mQuery & "order by a.vochdate,a.vochtype,a.vochno,a.corrcode,b.itemcode "
 
-        TRANSTBL = New DataTable("RptTable")
         TRANSTBL = getdata(dsnCompType, dsnCompStr, mQuery)
 
         ' Exits before the grid is rebound, so the previous results and totals stay on screen.
@@ -349,8 +344,7 @@ Public Class OEViewUndel
         End If
 
         Me.Cursor = Cursors.Default
-        Dim sHTMLcontent As String = ""
-        sHTMLcontent = ConvertToHtmlFile()
+        Dim sHTMLcontent As String = ConvertToHtmlFile()
         Me.Cursor = Cursors.Default
 
         ' ShowDialog blocks until the report window is closed.
@@ -460,7 +454,6 @@ Public Class OEViewUndel
     ''' are HTML-encoded.
     ''' </summary>
     Private Function ConvertToHtmlFile() As String
-        Dim htmlcontent As String = ""
         Dim AllColumns As String
         Dim RightAlignedColumns As String
 
@@ -478,18 +471,14 @@ Public Class OEViewUndel
         strBuilder.Append("<body>")
         strBuilder.Append("<br />")
 
-        strBuilder.Append("<center><h1>" & System.Net.WebUtility.HtmlEncode(Convert.ToString(scompnameprint)) & "</center></h1>")
+        strBuilder.Append("<center><h1>" & System.Net.WebUtility.HtmlEncode(scompnameprint) & "</center></h1>")
         strBuilder.Append("<center><h3>" & "Undelivered Items" & "</center></h3>")
         strBuilder.Append("<center><h3>For the Period : " & Format(datefm.Value, sDtFormatMMM) & " - " & Format(dateto.Value, sDtFormatMMM) & "</center></h3>")
 
         strBuilder.Append("<br />")
 
-        AllColumns = ""
-
-
         AllColumns = "ROWID,BRANCODE,VOCHTYPE,VOCHNO,VOCHDATE,PRTYNAME,TRANNO,ITEMCODE,ITEMDESC,BRANDDESC,"
         AllColumns = AllColumns & "QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
-        RightAlignedColumns = ""
         RightAlignedColumns = "ROWID,TRANNO,QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,NETAMNT"
 
         strBuilder.Append("<p class='ex1'>")
@@ -572,8 +561,7 @@ Public Class OEViewUndel
         strBuilder.Append("</body>")
         strBuilder.Append("</html>")
 
-        htmlcontent = strBuilder.ToString()
-        Return htmlcontent
+        Return strBuilder.ToString()
 
     End Function
 
